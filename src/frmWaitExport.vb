@@ -193,10 +193,12 @@ Public Class frmWaitExport
     End Function
 
     ''' <summary>
-    ''' Runs after the form is visible so the label shows. Close is always reached, so an unknown
-    ''' sRoutine closes at once.
+    ''' Runs each time the dialog becomes visible, so the label shows; Shown is raised only the first
+    ''' time under Mono, and the dialog is shown again for every export. Close is always reached, so
+    ''' an unknown sRoutine closes at once.
     ''' </summary>
-    Private Sub frmWaitExport_Shown(sender As Object, e As System.EventArgs) Handles Me.Shown
+    Private Sub frmWaitExport_Shown(sender As Object, e As System.EventArgs) Handles Me.VisibleChanged
+        If Not Visible Then Exit Sub
         If sRoutine = "Corrispettivi" Then
             EsportaFileDaRT(iDa, ia)
         ElseIf sRoutine = "ZPending" Then
