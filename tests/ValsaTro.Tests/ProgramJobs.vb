@@ -1,16 +1,73 @@
-''' <summary>Jobs 1-5: the start behind the registration check, the tray, the configuration and the logs.</summary>
+''' <summary>Jobs 1-5 and 17-20: the start behind the check, the tray, the configuration, the logs, the dialogs and the RT timer.</summary>
 <Collection("printer")>
 Public Class ProgramJobs
+
+    <Fact>
+    Public Sub StartBehindTheCheckReadsTheRtStateAndStartsTheDdeServer()
+        Dim f = Start(pending:=1, readState:=False)
+        Ui(Sub()
+               f.RT_LeggiStato()
+               f.VerificaChiusureRT(False)
+           End Sub)
+        Assert.Equal({"1511", "1510", "1214", "15140"}, Commands())
+        Dim state As String = File.ReadAllText(Dir & "\RTState.txt")
+        Assert.Contains("StatoRT=1", state)
+        Assert.Contains("Matricola=99IEA012345", state)
+        Assert.Contains("1 chiusura non inviata", NoGuiLog())
+        Assert.True(File.Exists(Path.Combine(Path.GetTempPath(), "Sidcomm95.dde")))
+    End Sub
+
+    <Fact>
+    Public Sub StartWithoutAPrinterShowsNotConnected()
+        StopPrinter()
+        File.WriteAllText(Dir & "\ValsaTro.ini", "[ValsaTro]" & vbCrLf & "PortType=ETH2" & vbCrLf & "PortIP2=127.0.0.1" & vbCrLf)
+        Messages.Clear()
+        Answering(Function(fm) ClickMsgBox(fm, "Cancel"),
+                  Sub()
+                      Main().NoGUI = False
+                      Dim g As New ValsaTro.frmMain
+                      Try
+                          g.Show()
+                          Assert.True(g.lblNotConnected.Visible)
+                          Assert.False(g.btnTools.Enabled)
+                          Assert.False(g.btnToolsRT.Enabled)
+                      Finally
+                          g.TimerProcessaComandi.Enabled = False
+                          g.Dispose()
+                          Main().NoGUI = True
+                      End Try
+                  End Sub)
+        Assert.Contains(Messages, Function(m) m.Contains("Errore di connessione"))
+    End Sub
+
+    <Fact>
+    Public Sub TrayHidesAndRestoresTheWindowAndCloses()
+        Dim f = Start()
+        Dim closing As Boolean = False
+        Ui(Sub()
+               f.WindowState = FormWindowState.Normal
+               f.ShowInTaskbar = True
+               f.WindowState = FormWindowState.Minimized
+               Assert.False(f.ShowInTaskbar)
+               f.mnuProprietà.PerformClick()
+               Assert.Equal(FormWindowState.Normal, f.WindowState)
+               Dim h As FormClosingEventHandler = Sub(s, e)
+                                                      closing = True
+                                                      e.Cancel = True
+                                                  End Sub
+               AddHandler f.FormClosing, h
+               f.mnuChiudi.PerformClick()
+               RemoveHandler f.FormClosing, h
+               f.WindowState = FormWindowState.Minimized
+           End Sub)
+        Assert.True(closing)
+    End Sub
 
     <Fact>
     Public Sub SaveConfigurationWritesEverySettingToTheIni()
         Dim f = Start()
         File.Delete(Dir & "\ValsaTro.ini")
-        Dim seen As New List(Of String)
-        Answering(Function(fm)
-                      If fm.GetType().Name.Contains("MessageBox") Then seen.Add(String.Join("|", fm.Controls.Cast(Of Control).Select(Function(c) c.GetType().Name & ":" & c.Text)))
-                      Return ClickMsgBox(fm, "OK")
-                  End Function,
+        Answering(Function(fm) ClickMsgBox(fm, "OK"),
                   Sub()
                       f.btnModificaConfig.PerformClick()
                       Assert.True(f.GroupBox4.Enabled)
@@ -21,7 +78,163 @@ Public Class ProgramJobs
         Dim ini As New ValsaTro.IniFile(Dir & "\ValsaTro.ini")
         Assert.Equal("CASSA", ini.GetString("ValsaTro", "PagCASH_descrizione", ""))
         Assert.Equal("ETH2", ini.GetString("ValsaTro", "PortType", ""))
-        Assert.Equal(1, ini.GetInteger("ValsaTro", "RTPagCASH", 0))
-        Assert.Contains(seen, Function(s) s.Contains("prossimo avvio"))
+        Assert.Equal(7, ini.GetInteger("ValsaTro", "RTPagCRT", 0))
+        Assert.Equal(1, ini.GetInteger("ValsaTro", "NoGUI", 0))
+        Assert.Contains(Messages, Function(m) m.Contains("prossimo avvio"))
+    End Sub
+
+    <Fact>
+    Public Sub DebugAndErrorLogsAreWrittenAndRotated()
+        Dim f = Start()
+        For Each s As String In {"DDE_DEBUG.TXT", "DDE_DEBUG.old", "CEFDLL_DEBUG.TXT", "CEFDLL_ERR.txt", "LOGERR.TXT"}
+            File.Delete(Path.Combine(Dir, s))
+        Next
+        SetField(f, "bDDEDebug", True)
+        ValsaTro.CefDll.bCEFDLLDebug = True
+        Try
+            Printer.RefuseNext(5)
+            Dde("[DRW][DRW][GETTFIS," & Dir & "\no\such\folder\t.txt]")
+        Finally
+            SetField(f, "bDDEDebug", False)
+            ValsaTro.CefDll.bCEFDLLDebug = False
+        End Try
+        Assert.Contains("[DRW]", File.ReadAllText(Dir & "\DDE_DEBUG.TXT"))
+        Assert.Contains("Write" & vbTab & "70081", File.ReadAllText(Dir & "\CEFDLL_DEBUG.TXT"))
+        Assert.Contains("70081" & vbTab & "05", File.ReadAllText(Dir & "\CEFDLL_ERR.txt"))
+        Assert.Contains("DdeCmd: GETTFIS", File.ReadAllText(Dir & "\LOGERR.TXT"))
+        File.WriteAllText(Dir & "\DDE_DEBUG.TXT", New String("x"c, 10000001))
+        ValsaTro.frmMain.LogDDEDebugRotate()
+        Assert.True(File.Exists(Dir & "\DDE_DEBUG.old"))
+        Assert.False(File.Exists(Dir & "\DDE_DEBUG.TXT"))
+    End Sub
+
+    <Fact>
+    Public Sub ToolsDialogPrintsReportsAndClosesTheDay()
+        Dim f = Start()
+        Dde("[OPENSF][PLU,PANE,1.50,1,1][CASH][EOD]")
+        Dim t As ValsaTro.frmCEFTools = Nothing
+        Ui(Sub() t = Forms().frmCEFTools)
+        Dialog(Sub() f.btnTools.PerformClick(), Function() Forms().frmCEFTools,
+               Sub()
+                   t.txtScTestDescrizione.Text = "PROVA"
+                   t.numScTestImporto.Value = 1.23D
+                   Click(t.btnStampaScontrino)
+               End Sub,
+               Sub() Click(t.btnImpostaDataOra),
+               Sub() Click(t.cmdPrintZ_data),
+               Sub()
+                   t.txtMFFrom.Value = 1
+                   t.txtMFTo.Value = 1
+                   Click(t.cmdPrintZ_Num)
+               End Sub,
+               Sub()
+                   t.txtEJFromScontr.Value = 1
+                   t.txtEJToScontr.Value = 1
+                   Click(t.cmdPrintEJ_scontrini)
+               End Sub,
+               Sub()
+                   t.txtEJFrom.Value = 1
+                   t.txtEJTo.Value = 1
+                   Click(t.cmdPrintEJ_Num)
+               End Sub,
+               Sub() Click(t.cmdFiscalizzazione),
+               Sub() Click(t.cmdNuovoDGFE),
+               Sub() Click(t.btnChiusuraFiscale))
+        Dim today As String = Date.Now.ToString("ddMMyy")
+        AssertSent("2002", "1104", "3001122PROVA                 000000123", "3011", "3013", "2001" & today, "5002", "500100010001",
+                   "8002" & today & "000100010", "8003000100010000", "2005", "8007", "30161", "220206", "2002")
+        Assert.Contains(Messages, Function(m) m.Contains("Data e ora impostate"))
+    End Sub
+
+    <Fact>
+    Public Sub RtToolsShowTheStatusAndAskThePassword()
+        Dim f = Start()
+        Dim t As ValsaTro.frmCEFToolsRT = Nothing
+        Ui(Sub()
+               Forms().frmCEFToolsRT = Nothing
+               t = Forms().frmCEFToolsRT
+           End Sub)
+        Password = "000"
+        Try
+            Dialog(Sub() f.btnToolsRT.PerformClick(), Function() Forms().frmCEFToolsRT,
+                   Sub()
+                       Assert.Equal("RT", t.lblStatoModAttR.Text)
+                       Assert.Equal("SI", t.lblStatoInSerR.Text)
+                       t.TabControl1.SelectedIndex = 1
+                       Assert.Equal(0, t.TabControl1.SelectedIndex)
+                       Password = "147896"
+                       t.TabControl1.SelectedIndex = 1
+                       Assert.Equal(1, t.TabControl1.SelectedIndex)
+                   End Sub)
+        Finally
+            Password = "147896"
+        End Try
+        Assert.Contains(Messages, Function(m) m.Contains("Il codice inserito non è valido"))
+    End Sub
+
+    <Fact>
+    Public Sub RtToolsTakeARegisterFromNewToInServiceAndThroughItsEvents()
+        Dim f = Start("0000")
+        Dim t As ValsaTro.frmCEFToolsRT = Nothing
+        Ui(Sub()
+               Forms().frmCEFToolsRT = Nothing
+               t = Forms().frmCEFToolsRT
+           End Sub)
+        Dialog(Sub() f.btnToolsRT.PerformClick(), Function() Forms().frmCEFToolsRT,
+               Sub() Click(t.btnGeneraChiave),
+               Sub()
+                   t.txtCensimentoCFT.Text = "RSSMRA80A01H501U"
+                   t.txtCensimentoPIL.Text = "12345678903"
+                   Click(t.btnCensimento)
+               End Sub,
+               Sub()
+                   t.txtAttivazioneCFT.Text = "RSSMRA80A01H501U"
+                   t.txtAttivazionePIL.Text = "12345678903"
+                   t.txtAttivazioneCFE.Text = "12345678903"
+                   t.chkAttivaRT.Checked = True
+                   Click(t.btnAttivazione)
+                   Assert.True(ValsaTro.CefDll.AttivazioneRT.RT)
+               End Sub,
+               Sub() Click(t.btnServizio),
+               Sub() Click(t.btnIntTecnicoSTART),
+               Sub()
+                   t.txtIntTecnicoCFT.Text = "RSSMRA80A01H501U"
+                   t.txtIntTecnicoPIL.Text = "12345678903"
+                   t.cbxIntTecnicoCIT.SelectedIndex = 0
+                   t.txtIntTecnicoNote.Text = "ok"
+                   Click(t.btnIntTecnicoEND)
+               End Sub,
+               Sub()
+                   Click(t.btnSospendi)
+                   Assert.True(ValsaTro.CefDll.AttivazioneRT.InMagazzino)
+               End Sub,
+               Sub()
+                   t.optEventoDismissione.Checked = True
+                   t.cmbEventoCodice.SelectedIndex = 1
+                   Click(t.btnEvento)
+               End Sub)
+        AssertSent("64011", "1510", "6401216RSSMRA80A01H501U1112345678903", "1510",
+                   "6401316RSSMRA80A01H501U11123456789031112345678903" & "0000001", "1510", "1511", "40011", "4004", "1511",
+                   "64015000000", "64040", "640411" & "16RSSMRA80A01H501U1112345678903" & "02OK", "1510", "2002", "1510",
+                   "640210060809MAGAZZINO", "1510", "6402300606" & "11SMALTIMENTO", "1510")
+        Assert.Equal(3, Messages.Where(Function(m) m.Contains("Procedura ultimata correttamente")).Count())
+    End Sub
+
+    <Fact>
+    Public Sub TimerStartsTheServiceOnceTheActivationDateIsReached()
+        Dim f = Start("1110", readState:=False)
+        Ui(Sub()
+               ValsaTro.CefDll.AttivazioneRT.RT = False
+               ValsaTro.CefDll.AttivazioneRT.DataAttivazioneRT = Date.Now.Date
+               f.TimerCambioStatoRT.Interval = 100
+               f.TimerCambioStatoRT.Enabled = True
+               Try
+                   Pump(Function() ValsaTro.CefDll.AttivazioneRT.RT)
+               Finally
+                   f.TimerCambioStatoRT.Enabled = False
+                   f.TimerCambioStatoRT.Interval = 60000
+               End Try
+           End Sub)
+        AssertSent("1001", "1010", "1511", "40011", "4003132MESSA IN SERVIZIO", "4004", "1511")
     End Sub
 End Class

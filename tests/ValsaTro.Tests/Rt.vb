@@ -219,6 +219,7 @@ Friend Module Rt
     Sub Dialog(ByVal open As Action, ByVal form As Func(Of Form), ByVal ParamArray steps As Action())
         Dim busy As Boolean = False
         Dim i As Integer = 0
+        Dim failure As Exception = Nothing
         Answering(Function(fm)
                       If ClickMsgBox(fm, "Yes") OrElse ClickMsgBox(fm, "OK") Then Return True
                       If TypeOf fm Is ValsaTro.MyInputBox Then
@@ -230,15 +231,31 @@ Friend Module Rt
                           busy = True
                           If i < steps.Length Then
                               i += 1
-                              steps(i - 1)()
+                              Dim stepToRun As Action = steps(i - 1)
+                              ' Run from the message loop, not inside this tick, so that the timer
+                              ' can answer the dialogs that the step opens.
+                              fm.BeginInvoke(New MethodInvoker(Sub()
+                                                                   Try
+                                                                       stepToRun()
+                                                                   Catch ex As Exception
+                                                                       failure = ex
+                                                                   End Try
+                                                                   busy = False
+                                                               End Sub))
                           Else
                               fm.Close()
+                              busy = False
                           End If
-                          busy = False
                           Return True
                       End If
                       Return False
-                  End Function, open)
+                  End Function,
+                  Sub()
+                      open()
+                      ' A dialog that hides itself for a wait dialog ends its modal loop and is shown again modeless.
+                      Pump(Function() failure IsNot Nothing OrElse Not (busy OrElse form().Visible))
+                  End Sub)
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
         Assert.Equal(steps.Length, i)
     End Sub
 
