@@ -27,6 +27,9 @@ Public Class ProgramJobs
                       Main().NoGUI = False
                       Dim g As New ValsaTro.frmMain
                       Try
+                          ' Out of the taskbar already, as frmMain_Resize puts it once minimised: a new
+                          ' window for a minimised form waits for a window manager under Xvfb.
+                          g.ShowInTaskbar = False
                           g.Show()
                           Assert.True(g.lblNotConnected.Visible)
                           Assert.False(g.btnTools.Enabled)
@@ -45,10 +48,6 @@ Public Class ProgramJobs
         Dim f = Start()
         Dim closing As Boolean = False
         Ui(Sub()
-               f.WindowState = FormWindowState.Normal
-               f.ShowInTaskbar = True
-               f.WindowState = FormWindowState.Minimized
-               Assert.False(f.ShowInTaskbar)
                f.mnuProprietà.PerformClick()
                Assert.Equal(FormWindowState.Normal, f.WindowState)
                Dim h As FormClosingEventHandler = Sub(s, e)
