@@ -1,3 +1,5 @@
+Imports System.Reflection
+
 ''' <summary>Jobs 1-5 and 17-20: the start behind the check, the tray, the configuration, the logs, the dialogs and the RT timer.</summary>
 <Collection("printer")>
 Public Class ProgramJobs
@@ -44,20 +46,29 @@ Public Class ProgramJobs
     End Sub
 
     <Fact>
-    Public Sub TrayHidesAndRestoresTheWindowAndCloses()
-        Dim f = Start()
+    Public Sub TrayRestoresTheWindowAndCloses()
+        Start()
         Dim closing As Boolean = False
         Ui(Sub()
-               f.mnuProprietà.PerformClick()
-               Assert.Equal(FormWindowState.Normal, f.WindowState)
-               Dim h As FormClosingEventHandler = Sub(s, e)
-                                                      closing = True
-                                                      e.Cancel = True
-                                                  End Sub
-               AddHandler f.FormClosing, h
-               f.mnuChiudi.PerformClick()
-               RemoveHandler f.FormClosing, h
-               f.WindowState = FormWindowState.Minimized
+               ' A window of its own, so that the program's main form stays open for the other tests.
+               Dim g As New ValsaTro.frmMain
+               RemoveHandler g.Load, CType(GetType(ValsaTro.frmMain).GetMethod("frmMain_Load", BindingFlags.NonPublic Or BindingFlags.Instance).CreateDelegate(GetType(EventHandler), g), EventHandler)
+               AddHandler g.FormClosing, Sub(s, e)
+                                             closing = True
+                                             e.Cancel = True
+                                         End Sub
+               Try
+                   g.ShowInTaskbar = False
+                   g.Show()
+                   g.mnuProprietà.PerformClick()
+                   Assert.True(g.ShowInTaskbar)
+                   Assert.Equal(FormWindowState.Normal, g.WindowState)
+                   g.mnuChiudi.PerformClick()
+                   Pump(Function() closing, 10)
+               Finally
+                   g.TimerProcessaComandi.Enabled = False
+                   g.Dispose()
+               End Try
            End Sub)
         Assert.True(closing)
     End Sub
