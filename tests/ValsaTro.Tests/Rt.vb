@@ -72,10 +72,6 @@ Friend Module Rt
         Return target.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
     End Function
 
-    Function GetField(ByVal target As Object, ByVal name As String) As Object
-        Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
-    End Function
-
     ''' <summary>
     ''' A new printer stand-in, and frmMain as Load leaves it before the registration check: the
     ''' settings of an empty ValsaTro.ini but PortType ETH2 at 127.0.0.1, connected, ID read, NoGUI on.
