@@ -13,7 +13,6 @@ Namespace NDde.Server
     Public Enum ExecuteResult
         Processed
         NotProcessed
-        TooBusy
     End Enum
 
     ''' <summary>The client connection that sent a command.</summary>
