@@ -601,7 +601,11 @@ Public Class frmCEFToolsRT
     End Sub
 
     Private Sub btnSospendi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSospendi.Click
+        ' Hidden while frmMain's modal steps run, as MyShowDialog does: a dialog opened over this
+        ' modal form while it stays the active one can't close.
+        Me.Hide()
         frmMain.SospendiAttivita()
+        Me.Show()
         aggiornaStatoRT()
     End Sub
 

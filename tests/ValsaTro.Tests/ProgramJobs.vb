@@ -165,11 +165,16 @@ Public Class ProgramJobs
                t = Forms().frmCEFToolsRT
            End Sub)
         Password = "000"
+        f.NoGUI = False
         Try
             Dialog(Sub() f.btnToolsRT.PerformClick(), Function() Forms().frmCEFToolsRT,
                    Sub()
                        Assert.Equal("RT", t.lblStatoModAttR.Text)
                        Assert.Equal("SI", t.lblStatoInSerR.Text)
+                       ' Suspended from the status page while the dialog is still modal, as a user does.
+                       Click(t.btnSospendi)
+                       Assert.Equal("SI", t.lblInMagazzinoR.Text)
+                       Assert.False(t.btnSospendi.Visible)
                        t.TabControl1.SelectedIndex = 1
                        Assert.Equal(0, t.TabControl1.SelectedIndex)
                        Password = "147896"
@@ -178,7 +183,11 @@ Public Class ProgramJobs
                    End Sub)
         Finally
             Password = "147896"
+            f.NoGUI = True
         End Try
+        AssertSent("640210060809MAGAZZINO", "1510")
+        Assert.Contains(Messages, Function(m) m.Contains("Confermi la sospensione"))
+        Assert.Contains(Messages, Function(m) m.Contains("Procedura ultimata correttamente"))
         Assert.Contains(Messages, Function(m) m.Contains("Il codice inserito non è valido"))
     End Sub
 
@@ -215,10 +224,6 @@ Public Class ProgramJobs
                    Click(t.btnIntTecnicoEND)
                End Sub,
                Sub()
-                   Click(t.btnSospendi)
-                   Assert.True(ValsaTro.CefDll.AttivazioneRT.InMagazzino)
-               End Sub,
-               Sub()
                    t.optEventoDismissione.Checked = True
                    t.cmbEventoCodice.SelectedIndex = 1
                    Click(t.btnEvento)
@@ -226,8 +231,8 @@ Public Class ProgramJobs
         AssertSent("64011", "1510", "6401216RSSMRA80A01H501U1112345678903", "1510",
                    "6401316RSSMRA80A01H501U11123456789031112345678903" & "0000001", "1510", "1511", "40011", "4004", "1511",
                    "64015000000", "64040", "640411" & "16RSSMRA80A01H501U1112345678903" & "02OK", "1510", "2002", "1510",
-                   "640210060809MAGAZZINO", "1510", "6402300606" & "11SMALTIMENTO", "1510")
-        Assert.Equal(3, Messages.Where(Function(m) m.Contains("Procedura ultimata correttamente")).Count())
+                   "6402300606" & "11SMALTIMENTO", "1510")
+        Assert.Equal(2, Messages.Where(Function(m) m.Contains("Procedura ultimata correttamente")).Count())
     End Sub
 
     <Fact>

@@ -1,4 +1,3 @@
-Imports System.Collections.Concurrent
 Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Threading
@@ -14,44 +13,46 @@ End Class
 ''' forms live.
 ''' </summary>
 Friend Module Rt
-    Private ReadOnly Work As New BlockingCollection(Of Action)
+    Private ReadOnly Started As New ManualResetEventSlim
+    Private AppLoop As SynchronizationContext
     Private UiThread As Thread
     Private DdeStarted As Boolean
     Friend Printer As FiscalPrinter
     Friend ReadOnly Dir As String = ValsaTro.My.MyProject.Application.Info.DirectoryPath
     Friend ReadOnly Journal As String = Path.Combine(Dir, "journal.txt")
 
-    ''' <summary>Runs action on the UI thread and waits for it.</summary>
+    ''' <summary>Runs action on the UI thread, in the application's message loop, and waits for it.</summary>
     Sub Ui(ByVal action As Action)
         If Thread.CurrentThread Is UiThread Then
             action()
             Return
         End If
-        SyncLock Work
+        SyncLock Started
             If UiThread Is Nothing Then
                 UiThread = New Thread(Sub()
-                                          SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
                                           Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
-                                          Do
-                                              Work.Take()()
-                                          Loop
+                                          AppLoop = New WindowsFormsSynchronizationContext()
+                                          SynchronizationContext.SetSynchronizationContext(AppLoop)
+                                          Started.Set()
+                                          Application.Run()
                                       End Sub)
                 UiThread.SetApartmentState(ApartmentState.STA)
                 UiThread.IsBackground = True
                 UiThread.Start()
+                Started.Wait()
             End If
         End SyncLock
         Dim err As Exception = Nothing
         Dim done As New ManualResetEventSlim
-        Work.Add(Sub()
-                     Try
-                         action()
-                     Catch ex As Exception
-                         err = ex
-                     Finally
-                         done.Set()
-                     End Try
-                 End Sub)
+        AppLoop.Post(Sub()
+                         Try
+                             action()
+                         Catch ex As Exception
+                             err = ex
+                         Finally
+                             done.Set()
+                         End Try
+                     End Sub, Nothing)
         If Not done.Wait(240000) Then Throw New TimeoutException()
         If err IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(err).Throw()
     End Sub
