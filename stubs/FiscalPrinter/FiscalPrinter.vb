@@ -129,6 +129,8 @@ Public Class FiscalPrinter
         Catch ex As SocketException
             ' Stop was called.
         Catch ex As ObjectDisposedException
+        Catch ex As InvalidOperationException
+            ' Stop was called before the first wait.
         End Try
     End Sub
 
