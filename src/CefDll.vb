@@ -446,14 +446,15 @@ Friend Class CefDll
                 If bCEFDLLDebug Then LogCEFDLLDebug("VbCEFWrite", s, RetVal, vRetErr)
                 If RetVal <> 0 Then LogCEFDLLErr("VbCEFWrite", s, RetVal, vRetErr)
 
-                ' Codes 16 and 64 are both handled as paper-out, though CustomErrMsg names 64 as
-                ' an open cover. The loop sends "1009" until Read returns "00". The command s is
-                ' not sent again here, and the caller gets 0 once the loop ends.
+                ' Codes 16 (paper out) and 64 (cover open) are handled alike. The loop sends "1009"
+                ' until Read returns "00". The command s is not sent again here, and the caller
+                ' gets 0 once the loop ends.
                 If RetVal = 16 Or RetVal = 64 Then
                     'Attendo il cambio carta ...
+                    Dim sCausa As String = If(RetVal = 64, "COPERCHIO APERTO nella stampante fiscale." & vbCrLf & "Chiudere il coperchio", "CARTA ESAURITA nella stampante fiscale." & vbCrLf & "Sostituire il rotolo")
 
                     Do
-                        frmMain.MyMsgBox2("CARTA ESAURITA nella stampante fiscale." & vbCrLf & "Sostituire il rotolo ed attendere l'eventuale ristampa dello scontrino in corso.", vbCritical + vbSystemModal)
+                        frmMain.MyMsgBox2(sCausa & " ed attendere l'eventuale ristampa dello scontrino in corso.", vbCritical + vbSystemModal)
                         RetVal = VbCEFWrite("1009", vRetErr)
                         If RetVal <> 0 Then LogCEFDLLErr("VbCEFWrite", "1009", RetVal, vRetErr)
                         If bCEFDLLDebug Then LogCEFDLLDebug("VbCEFWrite", "1009", RetVal, vRetErr)
@@ -504,6 +505,7 @@ Friend Class CefDll
 
                         ' -999 makes the logger leave out the vRet and vRetErr fields.
                         LogCEFDLLErr("ERRORE 99", sRet, -999, -999)
+                        RetVal = 99
 
                     End If
 
@@ -515,7 +517,6 @@ Friend Class CefDll
 
             Loop Until Not bInfinite
 
-            ' After the code 99 path this holds the result of the "1015" write, not 99.
             Return RetVal
 
         Catch ex As Exception
@@ -562,9 +563,8 @@ Friend Class CefDll
         If bCEFDLLDebug Then LogCEFDLLDebug("VbCEFClose", "", vRet, vRetErr)
         If vRet <> 0 Then LogCEFDLLErr("VbCEFClose", "", vRet, vRetErr)
 
-        ' Returns the system error out-parameter, not the driver return code. A failed close with
-        ' vRetErr 0 still gives 0 to the caller.
-        Return vRetErr
+        ' Returns the driver return code, 0 once closed.
+        Return vRet
 
     End Function
 

@@ -43,7 +43,7 @@ Partial Public Class frmMain
         ' While returns are queued, the number after "+" is reduced by their total in cents, and a
         ' negative result is treated as a "-" reply so the receipt is closed. Example:
         ' "+000001000" with iTotReso 1500 gives -500, which closes the receipt.
-        If iTotReso > 0 Then
+        If iTotReso > 0 And sEsito <> "" Then
             If sEsito.Substring(0, 1) = "+" Then
                 If IsNumeric(sEsito.Substring(1)) Then
                     T = CInt(sEsito.Substring(1))
@@ -223,8 +223,9 @@ Partial Public Class frmMain
         ' instead of waiting for a user.
         If NoGUI Then
             LogNoGUI(Prompt.ToString().Replace(vbCrLf, " "))
-            If Buttons And (MsgBoxStyle.YesNo Or MsgBoxStyle.YesNoCancel) Then Return MsgBoxResult.Yes
-            If Buttons And (MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.RetryCancel) Then Return MsgBoxResult.Retry
+            ' The low three bits of Buttons name the set of buttons.
+            If (Buttons And 7) = MsgBoxStyle.YesNo Or (Buttons And 7) = MsgBoxStyle.YesNoCancel Then Return MsgBoxResult.Yes
+            If (Buttons And 7) = MsgBoxStyle.AbortRetryIgnore Or (Buttons And 7) = MsgBoxStyle.RetryCancel Then Return MsgBoxResult.Retry
             Return MsgBoxResult.Ok
         Else
             Return MsgBox(Prompt, MsgBoxStyle.DefaultButton1 Or &H40000 Or Buttons, Title)
@@ -298,21 +299,24 @@ Partial Public Class frmMain
                     ' Characters 22–25 of the "1511" reply are four status flags and 26–31 the
                     ' activation date as ddMMyy. State "1110" with "1" at 34 triggers service
                     ' start, and the flags below are then read from the new reply.
-                    If sResp.Substring(22, 4) = "1110" And sResp.Substring(34, 1) = "0" Then
+                    If sResp.Substring(22, 4) = "1110" And Mid(sResp, 35, 1) = "0" Then
                         Dim s As String = sResp.Substring(26, 2) & "-" & sResp.Substring(28, 2) & "-20" & sResp.Substring(30, 2) & " 00:00"
                         CefDll.AttivazioneRT.DataAttivazioneRT = Date.ParseExact(s, "dd-MM-yyyy HH:mm", New System.Globalization.CultureInfo("en-US"))
                         VerificaDataRT(False)
 
-                    ElseIf sResp.Substring(22, 4) = "1110" And sResp.Substring(34, 1) = "1" Then
+                    ElseIf sResp.Substring(22, 4) = "1110" And Mid(sResp, 35, 1) = "1" Then
                         sResp = AttivaRT()
                         TimerCambioStatoRT.Enabled = False
                     End If
                     ' RT is true only when all four flags are "1".
-                    If sResp.Length >= 33 Then CefDll.AttivazioneRT.RT = (sResp.Substring(22, 4) = "1111")
-                    CefDll.AttivazioneRT.generateChiavi = (sResp.Substring(22, 1) = "1")
-                    CefDll.AttivazioneRT.Censita = (sResp.Substring(23, 1) = "1")
-                    CefDll.AttivazioneRT.Attivazione = (sResp.Substring(24, 1) = "1")
-                    CefDll.AttivazioneRT.InService = (sResp.Substring(25, 1) = "1")
+                    ' A failed reread after service start leaves the flags as they were.
+                    If sResp.Length >= 33 Then
+                        CefDll.AttivazioneRT.RT = (sResp.Substring(22, 4) = "1111")
+                        CefDll.AttivazioneRT.generateChiavi = (sResp.Substring(22, 1) = "1")
+                        CefDll.AttivazioneRT.Censita = (sResp.Substring(23, 1) = "1")
+                        CefDll.AttivazioneRT.Attivazione = (sResp.Substring(24, 1) = "1")
+                        CefDll.AttivazioneRT.InService = (sResp.Substring(25, 1) = "1")
+                    End If
                     CefDll.AttivazioneRT.InMagazzino = (RT_VerificaMagazzino() = -1)
                     CefDll.AttivazioneRT.OldPrinterRT = (CefDll.AttivazioneRT.RT AndAlso CheckOldPrinter())
                     WriteRtState()

@@ -170,7 +170,7 @@ Friend Class cItalPrinter
                     Dim checkByte As Char = readBuff.Substring(0, 1)
                     ' A reply with "ERR" at positions 5–7 counts as a failure even if it starts
                     ' with ACK. Its code is then read at positions 8–9.
-                    If readBuff.Length > 10 And readBuff.Substring(5, 3) = "ERR" Then checkByte = Chr(21)
+                    If readBuff.Length > 10 AndAlso readBuff.Substring(5, 3) = "ERR" Then checkByte = Chr(21)
                     ' ****************************************************************
                     ' Start of response string checking
                     ' ****************************************************************
@@ -203,8 +203,8 @@ Friend Class cItalPrinter
                                     ' reply read "00". A reply of 12 characters or fewer is
                                     ' compared whole, so the loop goes on.
                                     Do While riprintRequired <> "00"
-                                        frmMain.MyMsgBox("Carta esaurita nella stampante fiscale." & vbCrLf & vbCrLf _
-                                        & "Sostituire il rotolo ed attendere la eventuale ristampa.", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal, Nothing)
+                                        frmMain.MyMsgBox(If(lastError = 64, "Coperchio aperto nella stampante fiscale." & vbCrLf & vbCrLf & "Chiudere il coperchio", "Carta esaurita nella stampante fiscale." & vbCrLf & vbCrLf _
+                                        & "Sostituire il rotolo") & " ed attendere la eventuale ristampa.", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal, Nothing)
                                         lastReadBuff = ""
                                         PrivWrite("1009")
                                         riprintRequired = read2(2)
@@ -270,8 +270,8 @@ Friend Class cItalPrinter
                 If connected Then
                     retry = True
                 Else
-                    ' Giving up returns 0, the same value as success.
-                    Return 0
+                    ' Giving up returns -1, so the command counts as failed.
+                    Return -1
                 End If
             End Try
         End While

@@ -1,6 +1,6 @@
 Public Class frmCEFTools
     ''' <summary>
-    ''' Set only in Load; a closure run later from this dialog does not update it.
+    ''' Set in Load, which runs again after a closure made from this dialog.
     ''' </summary>
     Private MaxZ As Integer 'contiene il numero dell'ultima chiusura
 
@@ -41,6 +41,7 @@ Public Class frmCEFTools
         If MsgBox("Confermi la chiusura fiscale ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2) = MsgBoxResult.No Then Exit Sub
         Me.Hide()
         frmMain.EseguiEod(False)
+        frmCEFTools_Load(sender, e)
         Me.Show()
     End Sub
 

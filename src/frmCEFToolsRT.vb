@@ -261,8 +261,8 @@ Public Class frmCEFToolsRT
 
         ' Each field is sent as a two-digit length followed by the uppercased text. A 16-character
         ' code becomes "16" and the code, and 9 characters give "09".
-        cmd = "64012" & Microsoft.VisualBasic.Right("00" & txtCensimentoCFT.Text.Length, 2) & txtCensimentoCFT.Text.ToUpper
-        cmd &= Microsoft.VisualBasic.Right("00" & txtCensimentoPIL.Text.Length, 2) & txtCensimentoPIL.Text.ToUpper
+        cmd = "64012" & Microsoft.VisualBasic.Right("00" & txtCensimentoCFT.Text.Trim.Length, 2) & txtCensimentoCFT.Text.Trim.ToUpper
+        cmd &= Microsoft.VisualBasic.Right("00" & txtCensimentoPIL.Text.Trim.Length, 2) & txtCensimentoPIL.Text.Trim.ToUpper
 
         frmWaitCmd.cmd = cmd
         MyShowDialog(frmWaitCmd)
@@ -329,9 +329,9 @@ Public Class frmCEFToolsRT
         Tmp = DatePart(DateInterval.Year, Date.Now)
         TmpCurDate = s1 & s2 & Tmp.ToString().Substring(2)
 
-        TmpCFT = Microsoft.VisualBasic.Right("00" & txtAttivazioneCFT.Text.Length, 2) & txtAttivazioneCFT.Text
-        TmpPIL = Microsoft.VisualBasic.Right("00" & txtAttivazionePIL.Text.Length, 2) & txtAttivazionePIL.Text
-        TmpCFE = Microsoft.VisualBasic.Right("00" & txtAttivazioneCFE.Text.Length, 2) & txtAttivazioneCFE.Text
+        TmpCFT = Microsoft.VisualBasic.Right("00" & txtAttivazioneCFT.Text.Trim.Length, 2) & txtAttivazioneCFT.Text.Trim
+        TmpPIL = Microsoft.VisualBasic.Right("00" & txtAttivazionePIL.Text.Trim.Length, 2) & txtAttivazionePIL.Text.Trim
+        TmpCFE = Microsoft.VisualBasic.Right("00" & txtAttivazioneCFE.Text.Trim.Length, 2) & txtAttivazioneCFE.Text.Trim
 
         ' The chosen date is sent, with a trailing "0", only when it differs from today and is not
         ' past. Otherwise the fixed 7-character field "0000001" is sent.
@@ -415,10 +415,10 @@ Public Class frmCEFToolsRT
         Dim tipoV As String
         Dim cmd As String
 
-        nTmp = txtIntTecnicoCFT.Text.Length
-        TmpCFT = CStr(nTmp).PadLeft(2, "0") & txtIntTecnicoCFT.Text
-        nTmp = txtIntTecnicoPIL.Text.Length
-        TmpPIL = CStr(nTmp).PadLeft(2, "0") & txtIntTecnicoPIL.Text
+        nTmp = txtIntTecnicoCFT.Text.Trim.Length
+        TmpCFT = CStr(nTmp).PadLeft(2, "0") & txtIntTecnicoCFT.Text.Trim
+        nTmp = txtIntTecnicoPIL.Text.Trim.Length
+        TmpPIL = CStr(nTmp).PadLeft(2, "0") & txtIntTecnicoPIL.Text.Trim
         nTmp = txtIntTecnicoNote.Text.Length
         TmpDES = CStr(nTmp).PadLeft(2, "0") & txtIntTecnicoNote.Text
 
@@ -518,8 +518,8 @@ Public Class frmCEFToolsRT
         End If
     End Sub
     Public Sub CaricaComboEvento(ByVal Tipo As Integer)
-        ' Dismissal asks for the code every time. Cancel returns and leaves the previous list in
-        ' place.
+        ' Dismissal asks for the code every time. Cancel, like a wrong code, reverts to
+        ' FuoriServizio.
         If Tipo = E_Dismissione Then
             Dim dlg As MyInputBox
             Dim tmp As String
@@ -527,6 +527,7 @@ Public Class frmCEFToolsRT
 
             tmp = ""
             If dlg.ShowDialog("Inserire la password di sblocco per dismissione", "Password", "", tmp, False) = Windows.Forms.DialogResult.Cancel Then
+                optEventoFuoriServizio.Checked = True
                 Return
             End If
             If tmp <> "147896" And tmp <> "3698741" Then

@@ -302,7 +302,7 @@ Partial Public Class frmMain
                         Write("1023", True)
                         Dim sLetto As String = Read()
                         iTotGen = CInt(sLetto.Substring(0, 2))
-                        iTotGenFisc = CInt(sLetto.Substring(1, 2))
+                        iTotGenFisc = CInt(sLetto.Substring(2, 2))
 
                         'prende totali iva
                         For iSet As Integer = 0 To 3
@@ -443,9 +443,8 @@ Partial Public Class frmMain
                     Try
                         Dim sTipoReso As String = "1"
                         If Not ValidaParametriResoAnnullo(aCmd, False) Then
-                            sw.WriteLine(GetRealMatricola() & vbTab & CheckReso)
-                            MyMsgBox("Non sono stati forniti tutti i dati necessari per il Reso  ", MsgBoxStyle.Critical Or MsgBoxStyle.SystemModal, Nothing)
-                            Exit Sub
+                            sESitoPgm = "Non sono stati forniti tutti i dati necessari per il Reso  "
+                            Exit Try
                         End If
                         If sCmd = "GETRESO" Then
                             sTipoReso = "9"
@@ -493,6 +492,12 @@ Partial Public Class frmMain
 
                     Catch ex As Exception
                         LogErr("DdeCmd: " & cmd & vbTab & "Err: " & ex.Message)
+                        ' Only the VAT check of a found document can fail here: the session is
+                        ' closed and the return refused.
+                        If CheckReso = "1" Then
+                            Write("71010", True)
+                            CheckReso = "0"
+                        End If
                     End Try
                     sw.WriteLine(GetRealMatricola() & vbTab & CheckReso)
                 End Using

@@ -158,8 +158,8 @@ Partial Public Class frmMain
         ' True means the matricola is wrong. Any length other than 10 or 11 is rejected before the
         ' pattern is tried.
         If Matricola.Length < 10 Or Matricola.Length > 11 Then Return True
-        sExpression = "[A-Z,0-9]{2}[S,M,I,E][A-Z,0-9]{2}[0-9]{6}"
-        If Matricola.Length = 10 Then sExpression = "[A-Z,0-9]{2}[A-Z,0-9]{2}[0-9]{6}"
+        sExpression = "[A-Z0-9]{2}[SMIE][A-Z0-9]{2}[0-9]{6}"
+        If Matricola.Length = 10 Then sExpression = "[A-Z0-9]{2}[A-Z0-9]{2}[0-9]{6}"
         myRegex = New System.Text.RegularExpressions.Regex(sExpression)
         myMatch = myRegex.Match(Matricola)
         Return Not myMatch.Success

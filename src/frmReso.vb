@@ -1,6 +1,7 @@
 Imports System.Windows.Forms
 ''' <summary>
-''' The dialog hides rather than closes, so the caller can still read bOk and the fields after
+''' OK and Annulla end the modal dialog through DialogResult, which closes it without disposing it
+''' and enables the forms it disabled, so the caller can still read bOk and the fields after
 ''' ShowDialog returns.
 ''' </summary>
 Public Class frmReso
@@ -11,7 +12,7 @@ Public Class frmReso
     ''' Closing through Annulla leaves bOk False.
     ''' </summary>
     Private Sub btnAnnulla_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnnulla.Click
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
         Exit Sub
     End Sub
 
@@ -37,7 +38,7 @@ Public Class frmReso
         ' The matricola is uppercased before the caller copies it.
         txtMatricola.Text = txtMatricola.Text.ToUpper
         bOk = True
-        Me.Hide()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     ''' <summary>
@@ -59,7 +60,7 @@ Public Class frmReso
         End If
         bOk = False
         mAnnullo = bAnnullo
-        mcheckMatricola = bCheckMatricola
+        mcheckMatricola = bCheckMatricola And Not bAnnullo
     End Sub
 
     Private Sub frmReso_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown

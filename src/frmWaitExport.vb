@@ -143,7 +143,7 @@ Public Class frmWaitExport
             Loop
             CefDll.Write("7408", True)
             If Camm.ToString.Length > 0 Then
-                Dim sName As String = "CORRISPETTIVI_" & Date.Now.ToString("yyyyMMddhhmmss") & "_" & NumZ & ".xml"
+                Dim sName As String = "CORRISPETTIVI_" & Date.Now.ToString("yyyyMMddHHmmss") & "_" & NumZ & ".xml"
                 sName = sName.Replace("/", "").Replace(":", "")
                 File.WriteAllText(My.Application.Info.DirectoryPath & "\Corrispettivi\" & sName, Camm.ToString)
             End If

@@ -2,7 +2,7 @@ Imports ValsaTro.CefDll
 
 ''' <summary>
 ''' Sends cmd in the background. sEsito holds the reply, or "Errore" when the write returns
-''' non-zero.
+''' non-zero or throws.
 ''' </summary>
 Public Class frmWaitMessage
 
@@ -35,7 +35,7 @@ Public Class frmWaitMessage
     Private Sub BackgroundWorkerRT_RunWorkerCompleted(ByVal sender As Object, _
                                ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) _
                                Handles BackgroundWorkerRT.RunWorkerCompleted
-        sEsito = CStr(e.Result)
+        sEsito = If(e.Error Is Nothing, CStr(e.Result), "Errore")
         Timer1.Enabled = False
         Close()
     End Sub

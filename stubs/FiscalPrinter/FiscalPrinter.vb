@@ -232,7 +232,8 @@ Public Class FiscalPrinter
             Case "1015"
                 Return "ERR" & mLastDetail
             Case "1023"
-                Return "0" & (VatRate.Count(Function(r) r > 0) + 1).ToString("00")
+                ' Two 2-digit counters: the days closed, and the VAT rates in use plus one.
+                Return (mLastZ Mod 100).ToString("00") & (VatRate.Count(Function(r) r > 0) + 1).ToString("00")
             Case "1104"
                 Return mLastZ.ToString("0000") & mDocNum.ToString("0000")
             Case "1213"

@@ -91,6 +91,19 @@ Public Class DdeJobs
         Dde("[GETRESO," & Dir & "\reso.txt,0001,0001," & Today & ",01,1.00]")
         AssertSent("7101R00010001" & Today & "9", "1213020001", "71010")
         Assert.Equal("99IEA012345" & vbTab & "1", File.ReadAllLines(Dir & "\reso.txt").Last())
+        ' Without the price the VAT check fails: the session is closed and the return refused.
+        Dde("[GETRESO," & Dir & "\reso.txt,0001,0001," & Today & ",01]")
+        AssertSent("7101R00010001" & Today & "9", "1213020001", "71010", "7101R00010001" & Today & "9", "1213020001", "71010")
+        Assert.Equal("99IEA012345" & vbTab & "0", File.ReadAllLines(Dir & "\reso.txt").Last())
+        ' Data left wrong and the dialog cancelled: the result file still comes back, refused.
+        Answering(Function(fm)
+                      If Not TypeOf fm Is ValsaTro.frmReso Then Return False
+                      CType(fm, ValsaTro.frmReso).btnAnnulla.PerformClick()
+                      Return True
+                  End Function,
+                  Sub() Dde("[GETRESO," & Dir & "\reso.txt,x,0001," & Today & ",01,1.00]"))
+        Assert.Equal("99IEA012345" & vbTab & "0", File.ReadAllLines(Dir & "\reso.txt").Last())
+        Ui(Sub() Assert.True(Main().Enabled))
     End Sub
 
     <Fact>

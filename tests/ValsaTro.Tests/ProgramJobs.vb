@@ -112,6 +112,9 @@ Public Class ProgramJobs
         Assert.Contains("Write" & vbTab & "70081", File.ReadAllText(Dir & "\CEFDLL_DEBUG.TXT"))
         Assert.Contains("70081" & vbTab & "05", File.ReadAllText(Dir & "\CEFDLL_ERR.txt"))
         Assert.Contains("DdeCmd: GETTFIS", File.ReadAllText(Dir & "\LOGERR.TXT"))
+        ' Without a user interface each set of buttons gets its own answer.
+        Assert.Equal(MsgBoxResult.Retry, f.MyMsgBox("Riprovare ?", MsgBoxStyle.RetryCancel + MsgBoxStyle.Critical))
+        Assert.Equal(MsgBoxResult.Ok, f.MyMsgBox("Continuare ?", MsgBoxStyle.OkCancel))
         File.WriteAllText(Dir & "\DDE_DEBUG.TXT", New String("x"c, 10000001))
         ValsaTro.frmMain.LogDDEDebugRotate()
         Assert.True(File.Exists(Dir & "\DDE_DEBUG.old"))
@@ -202,7 +205,8 @@ Public Class ProgramJobs
         Dialog(Sub() f.btnToolsRT.PerformClick(), Function() Forms().frmCEFToolsRT,
                Sub() Click(t.btnGeneraChiave),
                Sub()
-                   t.txtCensimentoCFT.Text = "RSSMRA80A01H501U"
+                   ' Spaces typed around a code are not sent.
+                   t.txtCensimentoCFT.Text = " RSSMRA80A01H501U "
                    t.txtCensimentoPIL.Text = "12345678903"
                    Click(t.btnCensimento)
                End Sub,
@@ -224,6 +228,14 @@ Public Class ProgramJobs
                    Click(t.btnIntTecnicoEND)
                End Sub,
                Sub()
+                   ' Cancelling the dismissal password goes back to out of service.
+                   Password = Nothing
+                   Try
+                       t.optEventoDismissione.Checked = True
+                   Finally
+                       Password = "147896"
+                   End Try
+                   Assert.True(t.optEventoFuoriServizio.Checked)
                    t.optEventoDismissione.Checked = True
                    t.cmbEventoCodice.SelectedIndex = 1
                    Click(t.btnEvento)

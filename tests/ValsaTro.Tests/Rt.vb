@@ -211,7 +211,8 @@ Friend Module Rt
 
     ''' <summary>
     ''' Opens a dialog with open and, once form() is shown, runs each step in a tick of the test's
-    ''' timer, then closes it. Message boxes are answered with Yes or OK, input boxes with Password.
+    ''' timer, then closes it. Message boxes are answered with Yes or OK, input boxes with Password
+    ''' (Cancel when it is Nothing).
     ''' </summary>
     Sub Dialog(ByVal open As Action, ByVal form As Func(Of Form), ByVal ParamArray steps As Action())
         Dim busy As Boolean = False
@@ -221,7 +222,7 @@ Friend Module Rt
                       If ClickMsgBox(fm, "Yes") OrElse ClickMsgBox(fm, "OK") Then Return True
                       If TypeOf fm Is ValsaTro.MyInputBox Then
                           CType(fm, ValsaTro.MyInputBox).txtValue.Text = Password
-                          CType(fm, ValsaTro.MyInputBox).btnOK.PerformClick()
+                          If Password Is Nothing Then CType(fm, ValsaTro.MyInputBox).btnCancel.PerformClick() Else CType(fm, ValsaTro.MyInputBox).btnOK.PerformClick()
                           Return True
                       End If
                       If fm Is form() AndAlso Not busy Then

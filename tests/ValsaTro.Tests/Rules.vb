@@ -42,7 +42,7 @@ Public Class Rules
 
     <Fact>
     Public Sub LostConnectionIsReopenedAndTheCommandSentAgain()
-        Start()
+        Dim f = Start()
         Ui(Sub()
                Printer.Stop()
                Printer = New FiscalPrinter(9100, Journal)
@@ -51,6 +51,14 @@ Public Class Rules
            End Sub)
         Assert.Equal({"70081"}, Commands())
         Assert.Contains("riconnessione", NoGuiLog())
+        ' Declining to reconnect fails the command.
+        Printer.Stop()
+        f.NoGUI = False
+        Try
+            Answering(Function(fm) ClickMsgBox(fm, "No"), Sub() Assert.Equal(-1, ValsaTro.cItalPrinter.Write("70081")))
+        Finally
+            f.NoGUI = True
+        End Try
     End Sub
 
     <Fact>
@@ -100,8 +108,14 @@ Public Class Rules
                       reso.btnOK.PerformClick()
                       Return True
                   End Function,
-                  Sub() Dde("[OPENSF][PLU,LATTE,2.00,1,1][RES,PANE,1.50,1,1][RES,PANE,1.50,1,1][CASH,2.00]"))
-        AssertSent("310110122LATTE", "3003", "3007", "3011", "3013",
+                  Sub()
+                      Dde("[OPENSF][PLU,LATTE,2.00,1,1][RES,PANE,1.50,1,1][RES,PANE,1.50,1,1]")
+                      ' Paper runs out on a payment: its reply is empty and the receipt stays open.
+                      Printer.RefuseNext(16)
+                      Dde("[CASH,2.00,0][CASH,2.00]")
+                  End Sub)
+        Assert.DoesNotContain("comando CASH", NoGuiLog())
+        AssertSent("310110122LATTE", "300422", "1009", "3003", "3007", "3011", "3013",
                    "7101R00010001" & Today & "011", "310110122PANE ", "3011", "3013",
                    "7101R00010009" & Today & "011", "71010")
         Assert.Contains("Il Documento richiesto non è stato trovato", NoGuiLog())
