@@ -244,7 +244,7 @@ Public Class frmCEFToolsRT
         MyShowDialog(frmWaitCmd)
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCensimento.Click
+    Private Sub btnCensimento_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCensimento.Click
         Dim cmd As String
         If txtCensimentoCFT.Text.Trim = "" Or txtCensimentoPIL.Text.Trim = "" Then
             MsgBox("Inserire tutti i dati")
@@ -269,11 +269,11 @@ Public Class frmCEFToolsRT
 
     End Sub
 
-    Private Sub Label2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblAttivazioneCFT.Click
+    Private Sub lblAttivazioneCFT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblAttivazioneCFT.Click
 
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAttivazione.Click
+    Private Sub btnAttivazione_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAttivazione.Click
         ' Activation cannot be sent unless the telematic checkbox is ticked.
         If txtAttivazioneCFT.Text.Trim = "" Or txtAttivazionePIL.Text.Trim = "" Or txtAttivazioneCFE.Text.Trim = "" Or chkAttivaRT.Checked = False Then
             MsgBox("Inserire tutti i dati")

@@ -399,7 +399,7 @@ Partial Public Class frmMain
 #End Region
 
 #Region "Test Connessione, Pannello Info"
-    Private Sub btnTestScontrino_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTools.Click
+    Private Sub btnTools_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTools.Click
         MyShowDialog(frmCEFTools)
     End Sub
 

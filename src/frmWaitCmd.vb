@@ -7,7 +7,7 @@ Public Class frmWaitCmd
     Private spunti As String = ""
     Public cmd As String
 
-    Private Sub frmWait_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmWaitCmd_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Reset first so every early close reports failure.
         frmCEFToolsRT.bCmdRes = False
         Dim rRes As Integer = CefDll.Write(cmd, False)

@@ -3,7 +3,7 @@ Imports ValsaTro.CefDll
 
 ''' <summary>
 ''' Wait dialog driven by its public fields. Set sRoutine (and iDa, ia for "Corrispettivi") before
-''' showing it. The Shown handler runs the job and then closes the form.
+''' showing it. The VisibleChanged handler runs the job and then closes the form.
 ''' </summary>
 Public Class frmWaitExport
 
@@ -197,7 +197,7 @@ Public Class frmWaitExport
     ''' time under Mono, and the dialog is shown again for every export. Close is always reached, so
     ''' an unknown sRoutine closes at once.
     ''' </summary>
-    Private Sub frmWaitExport_Shown(sender As Object, e As System.EventArgs) Handles Me.VisibleChanged
+    Private Sub frmWaitExport_VisibleChanged(sender As Object, e As System.EventArgs) Handles Me.VisibleChanged
         If Not Visible Then Exit Sub
         If sRoutine = "Corrispettivi" Then
             EsportaFileDaRT(iDa, ia)
