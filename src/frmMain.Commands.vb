@@ -224,18 +224,18 @@ Partial Public Class frmMain
                         Dim iTotGenFisc As Integer
                         Dim sData As String
                         Dim sMatricola As String
-                        Dim sDataOraPg1001 As String
+                        Dim sLetto As String
 
                         Write("1004", True)
-                        sDataOraPg1001 = Read()
-                        iTotGenFisc = CInt(sDataOraPg1001.Substring(0, 4))
+                        sLetto = Read()
+                        iTotGenFisc = CInt(sLetto.Substring(0, 4))
                         Write("1003", True)
-                        sDataOraPg1001 = Read()
+                        sLetto = Read()
                         'in posizione 60 c'è la matricola
-                        sMatricola = sDataOraPg1001.Substring(60, 1)
+                        sMatricola = sLetto.Substring(60, 1)
                         Write("1001", True)
-                        sDataOraPg1001 = Read()
-                        sData = "20" & sDataOraPg1001.Substring(4, 2) & "-" & sDataOraPg1001.Substring(2, 2) & "-" & sDataOraPg1001.Substring(0, 2) & " " & sDataOraPg1001.Substring(6, 2) & ":" & sDataOraPg1001.Substring(8, 2)
+                        sLetto = Read()
+                        sData = "20" & sLetto.Substring(4, 2) & "-" & sLetto.Substring(2, 2) & "-" & sLetto.Substring(0, 2) & " " & sLetto.Substring(6, 2) & ":" & sLetto.Substring(8, 2)
                         'dati copiati nel file .tmp
                         sw.WriteLine(GetRealMatricola() & vbTab & iTotGenFisc.ToString & vbTab & sData & vbTab & vbTab & sMatricola)
                     End Using
@@ -259,23 +259,23 @@ Partial Public Class frmMain
                         Dim iTotGenFisc As Integer
                         Dim sData As String
                         Dim sMatricola As String
-                        Dim sDataOraPg1001 As String
+                        Dim sLetto As String
                         Dim iZNum As Integer
 
                         Write("1004", True)
-                        sDataOraPg1001 = Read()
-                        iTotGenFisc = CInt(sDataOraPg1001.Substring(0, 4))
+                        sLetto = Read()
+                        iTotGenFisc = CInt(sLetto.Substring(0, 4))
                         Write("1003", True)
-                        sDataOraPg1001 = Read()
+                        sLetto = Read()
                         'in posizione 60 c'è la matricola
-                        sMatricola = sDataOraPg1001.Substring(60, 1)
+                        sMatricola = sLetto.Substring(60, 1)
                         Write("1001", True)
-                        sDataOraPg1001 = Read()
-                        sData = "20" & sDataOraPg1001.Substring(4, 2) & "-" & sDataOraPg1001.Substring(2, 2) & "-" & sDataOraPg1001.Substring(0, 2) & " " & sDataOraPg1001.Substring(6, 2) & ":" & sDataOraPg1001.Substring(8, 2)
+                        sLetto = Read()
+                        sData = "20" & sLetto.Substring(4, 2) & "-" & sLetto.Substring(2, 2) & "-" & sLetto.Substring(0, 2) & " " & sLetto.Substring(6, 2) & ":" & sLetto.Substring(8, 2)
                         '---------ZNUM 28/9/2017 per RT multirepa
                         Write("1104", True)
-                        sDataOraPg1001 = Read()
-                        iZNum = CInt(sDataOraPg1001.Substring(0, 4)) + 1
+                        sLetto = Read()
+                        iZNum = CInt(sLetto.Substring(0, 4)) + 1
                         sw.WriteLine(GetRealMatricola() & vbTab & iTotGenFisc.ToString & vbTab & sData & vbTab & iZNum & vbTab & vbTab & sMatricola)
                     End Using
                     'fine file .tmp
@@ -463,12 +463,12 @@ Partial Public Class frmMain
                                     Dim sLetto1 As String
                                     Dim nTotIva As Double
                                     Dim nPrezzoIva As Double
-                                    Dim IvaUguale As Boolean
+                                    Dim SuperaTotIva As Boolean
                                     sLetto1 = Read()
                                     nTotIva = CDbl(sLetto1.Substring(4, 9)) / 100
                                     nPrezzoIva = CDbl(aCmd(6).Replace(".", ","))
-                                    IvaUguale = Math.Round(nPrezzoIva, 2) > Math.Round(nTotIva, 2)
-                                    If IvaUguale Then
+                                    SuperaTotIva = Math.Round(nPrezzoIva, 2) > Math.Round(nTotIva, 2)
+                                    If SuperaTotIva Then
                                         sESitoPgm = "Non è possibile rendere questo articolo perchè supera il totale iva del DCV originale"
                                         CheckReso = 2
                                     End If

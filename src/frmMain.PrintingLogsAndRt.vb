@@ -33,8 +33,8 @@ Partial Public Class frmMain
         Else
             ' Only the first RT-coded payment of a receipt is preceded by "3003". The flag is set
             ' back to True once the receipt closes.
-            If bFirsPagamentoRT Then CefDll.Write("3003", True)
-            bFirsPagamentoRT = False
+            If bFirstPagamentoRT Then CefDll.Write("3003", True)
+            bFirstPagamentoRT = False
             ' Example: code 1 and 12.50 give "3007" "01" "0000" "000001250".
             CefDll.Write("3007" & CodPagamentoRT.ToString.PadLeft(2, "0") & "0000" & (Importo * 100).ToString.PadLeft(9, "0"), True)
         End If
@@ -58,7 +58,7 @@ Partial Public Class frmMain
                 StampaFooter()
                 CefDll.Write("3013", True)
                 iTotReso = 0
-                bFirsPagamentoRT = True
+                bFirstPagamentoRT = True
                 If lReso.Count > 0 Then
                     ' lReso and lResoCmd are parallel lists, so index i must refer to the same
                     ' return in both. Both are cleared after the loop, so returns that were not

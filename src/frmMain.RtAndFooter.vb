@@ -127,7 +127,7 @@ Partial Public Class frmMain
 
     Private Sub WriteRtState()
         Dim tmpname As String = My.Application.Info.DirectoryPath & "\" & "RTState.tmp"
-        Dim xmlname As String = My.Application.Info.DirectoryPath & "\" & "RTState.txt"
+        Dim filename As String = My.Application.Info.DirectoryPath & "\" & "RTState.txt"
 
 
         ' The file is written completely under a temporary name and only then moved into place, so
@@ -143,10 +143,10 @@ Partial Public Class frmMain
             TWFile.WriteLine("Matricola=" & GetRealMatricola())
 
         End Using
-        If IO.File.Exists(xmlname) = True Then
-            IO.File.Delete(xmlname)
+        If IO.File.Exists(filename) = True Then
+            IO.File.Delete(filename)
         End If
-        IO.File.Move(tmpname, xmlname)
+        IO.File.Move(tmpname, filename)
     End Sub
 
 

@@ -143,13 +143,13 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Public, so code outside this form can read and change it.
     ''' </summary>
-    Public bCheckPasssaggioRT As Boolean = False
+    Public bCheckPassaggioRT As Boolean = False
     Private dllVer As String
     Private MF As String
     Private bNFIS As Boolean
     Private bFATT As Boolean
     Private bSBT As Boolean
-    Private bFirsPagamentoRT As Boolean = True
+    Private bFirstPagamentoRT As Boolean = True
     Private iLastDpt As Integer
     ''' <summary>
     ''' Starts at -1, unlike the other Integer fields, which start at 0.
