@@ -563,7 +563,7 @@ Public Class frmCEFToolsRT
         Dim Motivo As String
         Dim i As Integer
         Dim cmd As String
-        i = 1
+        i = E_FuoriServizio
         If cmbEventoCodice.SelectedIndex = -1 Or txtEventoDescrizione.Text.Trim = "" Then
             MsgBox("Inserire tutti i dati")
             Return
@@ -576,9 +576,9 @@ Public Class frmCEFToolsRT
         Motivo = Motivo.Length.ToString().PadLeft(2, "0") & Motivo
 
         If optEventoDisattivazione.Checked Then
-            i = 2
+            i = E_Disattivazione
         ElseIf optEventoDismissione.Checked Then
-            i = 3
+            i = E_Dismissione
         End If
 
         ' For example, Disattivazione with "00604 - Furto" and description "Furto" gives "64022" +

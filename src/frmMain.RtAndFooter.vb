@@ -74,8 +74,8 @@ Partial Public Class frmMain
         If CefDll.AttivazioneRT.RT Then Exit Sub
         If VerificaDataRT(True) = True Then
             If MF_DayIsOpen() = True Then
-                ' 262144 is MsgBoxStyle.MsgBoxSetForeground, which brings the warning to the
-                ' front.
+                ' 262144 (&H40000), which MyMsgBox also adds, is no MsgBoxStyle name: it is the
+                ' Windows topmost flag, which keeps the warning in front.
                 MsgBox("ATTENZIONE ... ESEGUIRE LA CHIUSURA FISCALE PER CONSENTIRE IL PASSAGGIO ALLA MODALITA' RT", CType(262144, MsgBoxStyle))
             Else
                 RT_LeggiStato()
