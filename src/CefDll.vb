@@ -89,7 +89,7 @@ Friend Class CefDll
 
             ' The network link always uses port 9100.
             vRet = VbCEFOpenEth(Ip, 9100, vRetErr)
-            If bCEFDLLDebug Then LogCEFDLLDebug("VbCEFOpenEth", CStr(Ip & ",9100"), vRet, vRetErr)
+            If bCEFDLLDebug Then LogCEFDLLDebug("VbCEFOpenEth", Ip & ",9100", vRet, vRetErr)
             Select Case vRet
                 Case 0
                     bDone = True
@@ -522,7 +522,7 @@ Friend Class CefDll
         Catch ex As Exception
             ' Returns the last driver code, or -1 if the exception came before the first write
             ' returned.
-            LogCEFDLLErr("VbCEFWrite", s & vbTab & ex.Message.ToString, RetVal, vRetErr)
+            LogCEFDLLErr("VbCEFWrite", s & vbTab & ex.Message, RetVal, vRetErr)
             Return RetVal
         End Try
 

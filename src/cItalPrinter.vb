@@ -197,7 +197,7 @@ Friend Class cItalPrinter
                                     ' ES 16 Carta esaurita
                                     ' ES 64 Coperchio aperto
 
-                                    Dim riprintRequired As Object = "11"
+                                    Dim riprintRequired As String = "11"
                                     ' "11" forces at least one pass. The loop keeps polling with
                                     ' 1009 and repeats the message until characters 9–10 of the
                                     ' reply read "00". A reply of 12 characters or fewer is
@@ -227,13 +227,9 @@ Friend Class cItalPrinter
                                     ' Es 99 Problema non identificato, richiedere dettaglio del problema
                                     ' Es. ERR 200   Slip in posizione errata
                                     PrivWrite("1015")
-                                    Dim errorResponse As Object
+                                    Dim errorResponse As String
                                     errorResponse = read2(2)
-                                    Dim internalErrorCode As String
-                                    Dim internalErrorDescription As Object
                                     If (errorResponse.Length > 12) Then
-                                        internalErrorCode = errorResponse.SubString(9, 3)
-                                        internalErrorDescription = errorResponse.Substring(12)
                                         LogErr("1015" & vbTab & "0" & vbTab & errorResponse, True)
                                         If errorResponse.Contains("ERR214") Then
                                             frmMain.MyMsgBox("ATTENZIONE ... il programma eseguirà una chiusura fiscale.", MsgBoxStyle.Critical + MsgBoxStyle.SystemModal, Nothing)

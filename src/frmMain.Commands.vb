@@ -470,7 +470,7 @@ Partial Public Class frmMain
                                     SuperaTotIva = Math.Round(nPrezzoIva, 2) > Math.Round(nTotIva, 2)
                                     If SuperaTotIva Then
                                         sESitoPgm = "Non è possibile rendere questo articolo perchè supera il totale iva del DCV originale"
-                                        CheckReso = 2
+                                        CheckReso = "2"
                                     End If
                                 End If
                             End If
@@ -524,7 +524,7 @@ Partial Public Class frmMain
                             If frmWaitMessage.sEsito = "Errore" Then
                                 Write("71010", True)
                                 sESitoPgm = "Il documento non può essere annullato "
-                                CheckAnnullo = 0
+                                CheckAnnullo = "0"
                                 Exit Try
                             End If
                         Else

@@ -28,7 +28,7 @@ Partial Public Class frmMain
         Else
             sTemp = "3004"
         End If
-        If CodPagamentoRT = "0" Then
+        If CodPagamentoRT = 0 Then
             CefDll.Write(sTemp & "22" & CefDll.SetDesCustom(Descrizione, True).PadRight(22).Substring(0, 22) & Format(Importo * 100, "000000000"), True)
         Else
             ' Only the first RT-coded payment of a receipt is preceded by "3003". The flag is set
@@ -393,14 +393,14 @@ Partial Public Class frmMain
                 frmWaitExport.sRoutine = "ZPending"
                 MyShowDialog(frmWaitExport)
                 If frmWaitExport.sResult <> "OK" Then
-                    MyMsgBox(frmWaitExport.sResult, CInt(MsgBoxStyle.DefaultButton1 & MsgBoxStyle.Exclamation))
+                    MyMsgBox(frmWaitExport.sResult, MsgBoxStyle.DefaultButton1 Or MsgBoxStyle.Exclamation)
                 Else
-                    MyMsgBox("Le chiusure in sospeso sono state inviate correttamente", CInt(MsgBoxStyle.DefaultButton1 & MsgBoxStyle.Information))
+                    MyMsgBox("Le chiusure in sospeso sono state inviate correttamente", MsgBoxStyle.DefaultButton1 Or MsgBoxStyle.Information)
                 End If
             End If
         Else
             If bMessage Then
-                MyMsgBox("Non esiste nessuna chiusura in sospeso da inviare al server AE", CInt(MsgBoxStyle.DefaultButton1 & MsgBoxStyle.Exclamation))
+                MyMsgBox("Non esiste nessuna chiusura in sospeso da inviare al server AE", MsgBoxStyle.DefaultButton1 Or MsgBoxStyle.Exclamation)
             End If
         End If
 

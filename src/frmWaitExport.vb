@@ -133,7 +133,6 @@ Public Class frmWaitExport
         Dim bRes As Boolean ' flag di completamento
         Dim Camm As New Text.StringBuilder
         If CefDll.Write("74000001" & FileName, True) = 0 Then ' invio comando
-            Camm = New System.Text.StringBuilder
             Do Until bRes = True
                 If CefDll.Write("7403120", False) = 0 Then ' invio comando
                     Camm.Append(CefDll.Read.Substring(3))
