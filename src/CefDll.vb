@@ -575,7 +575,6 @@ Friend Class CefDll
         Static lock As New Object
 
         SyncLock lock
-            ' The path is worked out once and kept for all later calls.
             If spath = "" Then spath = My.Application.Info.DirectoryPath & "\CEFDLL_DEBUG.TXT"
             ' -999 in vRet or vRetErr leaves that field empty. The debug and error logs each have
             ' their own lock and cached path, so calls to the same log do not interleave.

@@ -98,7 +98,6 @@ Friend Class cItalPrinter
 
         Dim read As String = ""
         Dim nbytes As Integer
-        ' VB array bounds are inclusive, so this buffer holds 1025 bytes.
         data = New [Byte](1024) {}
         'qui lavoro con un ciclo, per poter definire je tempo massimo di attesa per la risposta
         'in quanto certi dati possono arrivare velocemente (es. 1510 risposta di 2 caratteri)
@@ -507,8 +506,6 @@ Friend Class cItalPrinter
         End Select
     End Function
     Private Shared Sub LogCEFDLLDebug(ByVal sType As String, ByVal sData As String, ByVal vRet As String)
-        ' The Static file name and lock object are created once for this method. Calls from
-        ' different threads write one line at a time.
         Static sFileName As String
         Static oLck As New Object
         Dim s As String

@@ -457,7 +457,6 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function CheckPagamentoRT(ByVal a() As String) As Integer
         If (UBound(a) > 1) Then
-            ' Val returns 0 for text that does not start with a number.
             Return Val(a(2))  'ritorna 0 se non è un numero
         ElseIf UBound(a) >= 0 Then
             Return GetPagamentoRTdefault(a(0))

@@ -8,24 +8,11 @@ Partial Public Class frmMain
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    ''' <summary>
-    ''' WithEvents lets Handles clauses bind to these controls. Assigning a new object to one of
-    ''' these fields moves its handlers to that object.
-    ''' </summary>
     Friend WithEvents NotifyIcon1 As System.Windows.Forms.NotifyIcon
     Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents mnuProprietà As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuChiudi As System.Windows.Forms.ToolStripMenuItem
-    ''' <summary>
-    ''' DoWork of a BackgroundWorker runs on a thread-pool thread, so it must not touch this form's
-    ''' controls directly. ReportProgress and RunWorkerCompleted are the routes back to the UI
-    ''' thread.
-    ''' </summary>
     Friend WithEvents BackgroundWorkerDDE As System.ComponentModel.BackgroundWorker
-    ''' <summary>
-    ''' A Windows Forms timer ticks on the UI thread through the message loop. A long Tick handler
-    ''' therefore freezes the form and delays the next tick rather than overlapping it.
-    ''' </summary>
     Friend WithEvents TimerProcessaComandi As System.Windows.Forms.Timer
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents Label1 As System.Windows.Forms.Label
@@ -105,10 +92,6 @@ Partial Public Class frmMain
 
     Private ini As IniFile
 
-    ''' <summary>
-    ''' String fields start as Nothing rather than empty until assigned. Boolean fields start False
-    ''' and Integer fields start at 0.
-    ''' </summary>
     Private DDEServiceName As String
     Private PortType As String
     Private PortCOM As Integer
@@ -134,15 +117,9 @@ Partial Public Class frmMain
     Private iRTPagBMAT As Integer
     Private iRTPagCRT As Integer
     Private bDDEDebug As Boolean
-    ''' <summary>
-    ''' Created with the form, so these lists are never Nothing unless reassigned.
-    ''' </summary>
     Private lReso As New List(Of String)
     Private lResoCmd As New List(Of String)
     Private iTotReso As Integer
-    ''' <summary>
-    ''' Public, so code outside this form can read and change it.
-    ''' </summary>
     Public bCheckPassaggioRT As Boolean = False
     Private dllVer As String
     Private MF As String
@@ -151,9 +128,6 @@ Partial Public Class frmMain
     Private bSBT As Boolean
     Private bFirstPagamentoRT As Boolean = True
     Private iLastDpt As Integer
-    ''' <summary>
-    ''' Starts at -1, unlike the other Integer fields, which start at 0.
-    ''' </summary>
     Private iLastIva As Integer = -1
     Public NoGUI As Boolean
     Private bFooterEnable As Boolean
@@ -162,10 +136,6 @@ Partial Public Class frmMain
     Private iFooter2Logo As Integer
     Private sFooter2Text As String
 
-    ''' <summary>
-    ''' Every control field is Nothing until InitializeComponent returns, so nothing that reads them
-    ''' may run before it.
-    ''' </summary>
     Public Sub New()
         InitializeComponent()
     End Sub
@@ -173,11 +143,7 @@ Partial Public Class frmMain
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        ' Finally makes the base form dispose even if disposing the container throws.
         Try
-            ' components stays Nothing when the designer added nothing that needs a container.
-            ' disposing is False on the finalizer path, where other managed objects must not be
-            ' touched.
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
