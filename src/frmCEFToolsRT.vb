@@ -506,7 +506,7 @@ Public Class frmCEFToolsRT
         btnSospendi.Visible = Not CefDll.AttivazioneRT.InMagazzino
     End Sub
 
-    Private Sub optEventoFuoriServizio_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optEventoFuoriServizio.CheckedChanged, optEventoDisattivazione.CheckedChanged, optEventoDismissione.CheckedChanged
+    Private Sub optEvento_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optEventoFuoriServizio.CheckedChanged, optEventoDisattivazione.CheckedChanged, optEventoDismissione.CheckedChanged
         Dim rdSender As RadioButton
         Dim tipo As Integer
         rdSender = CType(sender, RadioButton)
@@ -595,10 +595,10 @@ Public Class frmCEFToolsRT
     End Sub
 
     Private Sub cmbEventoCodice_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbEventoCodice.SelectedIndexChanged
-        Dim rdSender As ComboBox
-        rdSender = CType(sender, ComboBox)
+        Dim cmbSender As ComboBox
+        cmbSender = CType(sender, ComboBox)
         ' Index 8 skips the code and the " - " separator, so "00604 - Furto" gives "Furto".
-        txtEventoDescrizione.Text = rdSender.Text.Substring(8)
+        txtEventoDescrizione.Text = cmbSender.Text.Substring(8)
     End Sub
 
     Private Sub btnSospendi_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSospendi.Click
